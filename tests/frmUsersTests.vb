@@ -13,6 +13,12 @@ Public Class frmUsersTests
         Return items.Cast(Of Object)().Select(Function(i) i.ToString()).ToArray()
     End Function
 
+    Private Shared Function RoleService(ByVal ParamArray roles() As RoleData) As cXPEAPIService
+        Dim service As New cXPEAPIService()
+        service.AddDataObjects(ApplicationDataTypes.Role, roles)
+        Return service
+    End Function
+
     <Fact>
     Public Sub UpdateSettings_RelabelsOnlyTheChangedSettings()
         Dim form As New frmUsers()
@@ -79,6 +85,22 @@ Public Class frmUsersTests
         ' The record id is back to -1, so PostSave finds no badges.
         form.PostSave()
         Assert.Empty(service.LastBadges)
+    End Sub
+
+    <Fact>
+    Public Sub ClearFields_WithoutEntrant_SelectsTheNonAdminRoleWithFewestPermissions()
+        Dim form = Program.OpenUsersForm(RoleService(
+            New RoleData With {.id = 1, .name = "Admin", .is_admin = True},
+            New RoleData With {.id = 2, .name = "Clerk", .can_add_records = True, .can_edit_records = True,
+                               .can_delete_records = True, .can_view_records = True},
+            New RoleData With {.id = 3, .name = "Viewer", .can_add_records = True, .can_view_records = True},
+            New RoleData With {.id = 4, .name = "Reader", .can_view_records = True, .can_login_handheld = True}), "")
+        form.ClearFields()
+        Assert.Equal("Viewer", form.cboRoles.Text)
+
+        form = Program.OpenUsersForm(RoleService(New RoleData With {.id = 1, .name = "Admin", .is_admin = True}), "")
+        form.ClearFields()
+        Assert.Equal(-1, form.cboRoles.SelectedIndex)
     End Sub
 
     <Fact>
