@@ -32,11 +32,12 @@ Namespace Global.XPressEntry
             For Each f In fields
                 table.Columns.Add(f.Name, If(Nullable.GetUnderlyingType(f.FieldType), f.FieldType))
             Next
+            Dim recordOfRow As New Dictionary(Of DataRow, BaseData)
             For Each record In records
-                table.Rows.Add(fields.Select(Function(f) If(f.GetValue(record), DBNull.Value)).ToArray())
+                recordOfRow(table.Rows.Add(fields.Select(Function(f) If(f.GetValue(record), DBNull.Value)).ToArray())) = record
             Next
             Try
-                Return table.Select(sCriteria, sOrder).Select(Function(row) records(table.Rows.IndexOf(row))).
+                Return table.Select(sCriteria, sOrder).Select(Function(row) recordOfRow(row)).
                     Skip(Math.Max(iStart, 0)).Take(If(iCount < 0, Integer.MaxValue, iCount)).ToList()
             Catch ex As Exception
                 sErr = ex.Message
