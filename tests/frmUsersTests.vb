@@ -6,7 +6,7 @@ Imports XPressEntryForms
 Imports UsersForm
 Imports Xunit
 
-' Each job of the Users form, with the form joined to the records service as the example joins it.
+' Each step of the Users form, with the form joined to the records service as the example joins it.
 Public Class frmUsersTests
 
     Private Shared Function Names(ByVal items As IEnumerable) As String()
